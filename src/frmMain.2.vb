@@ -332,6 +332,7 @@ Partial Public Class frmMain
     Private Sub frmMain_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             'Fensterposition wiederherstellen
+            gvLieferscheine.SaveLayoutToStream(LayoutDesigner)
             If IO.File.Exists(Application.StartupPath & "\layoutL.xml") Then gvLieferscheine.RestoreLayoutFromXml(Application.StartupPath & "\layoutL.xml")
         Catch ex As Exception
 

@@ -10,6 +10,8 @@ Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
 
+    Private LayoutDesigner As New MemoryStream
+
     Private Sub TransferPosCSVoMDB()
         Try
             Dim dt As New Data.DataTable
@@ -311,6 +313,51 @@ Partial Public Class frmMain
     Private Sub bbiDruckErledigt_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiDruckErledigt.ItemClick
         Try
             Drucken(True)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the print preview of the grid's rows with its visible columns: all rows, or with
+    ''' nurErledigte only the finished ones (Status 2). The grid's own filter is back afterwards.
+    ''' </summary>
+    Private Sub Drucken(ByVal nurErledigte As Boolean)
+        Dim filter As String = gvLieferscheine.ActiveFilterString
+        Try
+            gvLieferscheine.ActiveFilterString = IIf(nurErledigte, "[Status] = 2", "")
+            gcLieferscheine.ShowPrintPreview()
+        Catch ex As Exception
+            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, "Fehler!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            gvLieferscheine.ActiveFilterString = filter
+        End Try
+    End Sub
+
+    Private Sub bbiDruckSpaltenwahl_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiDruckSpaltenwahl.ItemClick
+        Try
+            ' Columns unchecked here are hidden in the grid and so left out of the print.
+            gvLieferscheine.ShowCustomization()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub bbiKontoeinstellungen_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiKontoeinstellungen.ItemClick
+        Try
+            ' Abbrechen keeps the old number.
+            If Inputbox.Show("DHL-Abrechnungsnummer National:", "Kontoeinstellungen", DHL_Abnr_National) = DialogResult.OK Then IniWrite("DHL", "Abrechnungsnummer_National", Inputbox.defaultvalue.Text, "")
+            If Inputbox.Show("DHL-Abrechnungsnummer International:", "Kontoeinstellungen", DHL_Abnr_International) = DialogResult.OK Then IniWrite("DHL", "Abrechnungsnummer_International", Inputbox.defaultvalue.Text, "")
+            If Inputbox.Show("DHL-Abrechnungsnummer Europaket:", "Kontoeinstellungen", DHL_Abnr_Europaket) = DialogResult.OK Then IniWrite("DHL", "Abrechnungsnummer_Europaket", Inputbox.defaultvalue.Text, "")
+            EinstellungenLadenDHL()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub bbiLayoutReset_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiLayoutReset.ItemClick
+        Try
+            ' Back to the designer's layout, kept in frmMain_Load before layoutL.xml was restored.
+            LayoutDesigner.Position = 0
+            gvLieferscheine.RestoreLayoutFromStream(LayoutDesigner)
+            IO.File.Delete(Application.StartupPath & "\layoutL.xml")
         Catch ex As Exception
         End Try
     End Sub

@@ -40,6 +40,7 @@ Module modMain
             Else
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
+                AddHandler Application.ApplicationExit, AddressOf Application_Exit
                 _mainForm = New frmMain
                 'Inserting the code, to trigger the LookAndFeel stuff
                 If Not String.IsNullOrEmpty(My.Settings.SkinName) Then
