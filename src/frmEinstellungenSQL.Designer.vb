@@ -49,7 +49,7 @@ Partial Class frmEinstellungenSQL
         Me.chkSQL.Name = "chkSQL"
         Me.chkSQL.Size = New System.Drawing.Size(250, 20)
         Me.chkSQL.TabIndex = 4
-        Me.chkSQL.Text = "WWS auf SQL-Server (sonst Access-Datei)"
+        Me.chkSQL.Text = "SQL-Server (sonst Access-Datei)"
         Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOK.Location = New System.Drawing.Point(204, 148)
         Me.btnOK.Name = "btnOK"

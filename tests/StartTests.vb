@@ -37,4 +37,30 @@ Public Class StartTests
             Assert.True(Directory.Exists(csv))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Tray_MinimizedShowsTheIcon_DoubleClickRestores()
+        ' Minimizing is the window manager's work: the test brings one to its X screen.
+        Dim wm As Process = Process.Start(New ProcessStartInfo("openbox") With {.UseShellExecute = False})
+        Try
+            Using w As New Wws(), d As New Dialogs(), f As frmMain = w.Start()
+                Thread.Sleep(1000)
+                f.WindowState = FormWindowState.Minimized
+                Dim until As Date = Now.AddSeconds(5)
+                While Not f.NotifyIconV.Visible AndAlso Now < until
+                    Application.DoEvents()
+                End While
+                Assert.True(f.NotifyIconV.Visible)
+                GetType(NotifyIcon).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.NotifyIconV, {EventArgs.Empty})
+                until = Now.AddSeconds(5)
+                While f.NotifyIconV.Visible AndAlso Now < until
+                    Application.DoEvents()
+                End While
+                Assert.Equal(FormWindowState.Normal, f.WindowState)
+                Assert.False(f.NotifyIconV.Visible)
+            End Using
+        Finally
+            wm.Kill()
+        End Try
+    End Sub
 End Class
