@@ -83,7 +83,6 @@ Public Class WwsTests
                 f.btnInDBSchreiben.PerformClick()
             End Using
             Assert.Equal("Problem beim Speichern", caption)
-            w.Query("CREATE TABLE LieferscheinVerschickt (Lieferschein TEXT, Status INT, Versandart TEXT, Verfahren INT, Produkt INT, Service INT, Kolli INT, Beipack TEXT, Anzahl INT, Gewicht1 FLOAT, Gewicht2 FLOAT, Gewicht3 FLOAT, Gewicht4 FLOAT, Gewicht5 FLOAT, Gewicht6 FLOAT, Gewicht7 FLOAT, Gewicht8 FLOAT, Gewicht9 FLOAT, Versandkosten FLOAT, Kommentar TEXT)")
         End Using
     End Sub
 
@@ -114,11 +113,12 @@ Public Class WwsTests
     Public Sub HandOver_EuropaketWithoutFrankaturBecomesStatus3()
         Using w As New Wws(), d As New Dialogs()
             IniWrite("DHL", "Abrechnungsnummer_Europaket", "22222222225401")
-            Dim f As frmMain = w.Start()
-            Row("L24004")("Service") = 0
-            Row("L24004")("Status") = 1
-            f.btnTransferPos.PerformClick()
-            Assert.Equal(3, Row("L24004")("Status"))
+            Using f As frmMain = w.Start()
+                Row("L24004")("Service") = 0
+                Row("L24004")("Status") = 1
+                f.btnTransferPos.PerformClick()
+                Assert.Equal(3, Row("L24004")("Status"))
+            End Using
         End Using
     End Sub
 
