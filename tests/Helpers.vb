@@ -15,6 +15,8 @@ Public Class Dialogs
     Private ReadOnly busy As New HashSet(Of Form)
     Private waiting As Integer
     Public ReadOnly Unexpected As New List(Of String)
+    ''' <summary>The captions of the dialogs answered, in turn.</summary>
+    Public ReadOnly Seen As New List(Of String)
 
     Public ReadOnly Property Pending As Integer
         Get
@@ -42,6 +44,7 @@ Public Class Dialogs
             Return
         End If
         Dim a = answers.Dequeue()
+        Seen.Add(f.Text)
         busy.Add(f)
         f.BeginInvoke(Sub()
                           a(f)

@@ -27,14 +27,10 @@ Public Class WwsTests
 
     <Fact>
     Public Sub Fetch_WrongPort_SaysKeineVerbindungAndStaysEmpty()
-        Dim seen As String = ""
-        Using w As New Wws(), d As New Dialogs(Sub(m)
-                                                    seen = m.Text
-                                                    m.DialogResult = DialogResult.OK
-                                                End Sub)
+        Using w As New Wws(), d As New Dialogs(Dialogs.Answer(DialogResult.OK))
             w.SetServer("localhost,1")
             Using f As frmMain = w.Start()
-                Assert.Equal("Keine Verbindung", seen)
+                Assert.Equal({"Keine Verbindung"}, d.Seen)
                 Assert.Empty(LsNrs())
             End Using
         End Using
@@ -75,14 +71,10 @@ Public Class WwsTests
             Assert.Empty(d.Unexpected)
 
             w.Query("DROP TABLE LieferscheinVerschickt")
-            Dim caption As String = ""
-            Using d2 As New Dialogs(Sub(m)
-                                        caption = m.Text
-                                        m.DialogResult = DialogResult.OK
-                                    End Sub)
+            Using d2 As New Dialogs(Dialogs.Answer(DialogResult.OK))
                 f.btnInDBSchreiben.PerformClick()
+                Assert.Equal({"Problem beim Speichern"}, d2.Seen)
             End Using
-            Assert.Equal("Problem beim Speichern", caption)
         End Using
     End Sub
 
