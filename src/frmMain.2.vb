@@ -232,6 +232,16 @@ Partial Public Class frmMain
             Return False
         End Try
     End Function
+    ''' <summary>
+    ''' Lets go of the WWS connections (open, or Nothing after a failed check), so the next check
+    ''' connects with the settings just reloaded.
+    ''' </summary>
+    Private Sub VerbindungenFreigeben()
+        If sc IsNot Nothing Then sc.Close()
+        If mc IsNot Nothing Then mc.Close()
+        sc = New System.Data.SqlClient.SqlConnection
+        mc = New System.Data.OleDb.OleDbConnection
+    End Sub
     Private Function EA_OLEDBConnectionPrüfung() As Boolean
         Try
             If MDB_Path.Length = 0 Then

@@ -122,6 +122,7 @@ Partial Public Class frmMain
             ' Settings are reloaded after the dialog because UseWWSSQL and the connection data may
             ' have changed.
             EinstellungenLaden()
+            VerbindungenFreigeben()
             If UseWWSSQL Then
                 If Not SQLDBConnectionPrüfung() Then
                     DevExpress.XtraEditors.XtraMessageBox.Show("Es konnte keine WWS-SQL-DB-Verbindung hergestellt werden. Bitte prüfen Sie Ihre Einstellungen", "Keine Verbindung", MessageBoxButtons.OK, MessageBoxIcon.Information)

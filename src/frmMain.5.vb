@@ -122,7 +122,7 @@ Partial Public Class frmMain
                         ' International parcels need a first customs row with a description and
                         ' with non-zero quantity, weight and value. Only the first child row is
                         ' checked.
-                        If rows12.Length = 0 OrElse rows12(0)("Beschreibung").ToString.Length = 0 OrElse rows12(0)("Menge") = 0 OrElse rows12(0)("Gewicht") = 0 OrElse rows12(0)("Wert") = 0 Then r("Status") = 3
+                        If rows12.Length = 0 OrElse rows12(0)("Beschreibung").ToString.Length = 0 OrElse NINI(rows12(0)("Menge")) = 0 OrElse NIND(rows12(0)("Gewicht")) = 0 OrElse NIND(rows12(0)("Wert")) = 0 Then r("Status") = 3
                     Case 54
                         ' Europaket needs a Frankatur, either already present or set by services
                         ' 5410 to 5413.
@@ -187,6 +187,7 @@ Partial Public Class frmMain
             frmEinstellungenACC.ShowDialog()
             ' Settings are reloaded whether or not the dialog was confirmed.
             EinstellungenLaden()
+            VerbindungenFreigeben()
             If UseWWSSQL Then
                 If Not SQLDBConnectionPrüfung() Then DevExpress.XtraEditors.XtraMessageBox.Show("Es konnte keine WWS-SQL-DB-Verbindung hergestellt werden. Bitte prüfen Sie Ihre Einstellungen", "Keine Verbindung", MessageBoxButtons.OK, MessageBoxIcon.Information) : Exit Sub
             Else

@@ -38,6 +38,33 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub Einstellungen_ConnectWithTheNewSettings()
+        Using w As New Wws(), f As frmMain = w.Start()
+            Dim port As String = "localhost," & w.Server.Port
+            Dim shown As Func(Of String, Boolean) = Function(lsNr) dtBearbeiten.Select("LsNr = '" & lsNr & "'").Length = 1
+            w.Query("INSERT INTO LieferscheinVerschickt (Lieferschein, Status) VALUES ('A1007', 0); INSERT INTO Formularverfolgung (Lieferschein, Lieferscheinnummer) VALUES ('A1007', 'L24007')")
+            Using d As New Dialogs(Fill("txtServer", "localhost,1"), Dialogs.Answer(DialogResult.OK), Fill("txtServer", port))
+                f.bbiEinstellungenSQL.PerformClick()
+                Assert.Equal("Keine Verbindung", d.Seen.Last())
+                f.bbiEinstellungenSQL.PerformClick()
+                Assert.True(shown("L24007"))
+            End Using
+
+            Dim second As String = Path.Combine(w.Work, "second.db")
+            WwsServer.TdsServer.Seed(second)
+            w.Query("INSERT INTO LieferscheinVerschickt (Lieferschein, Status) VALUES ('A1008', 0); INSERT INTO Formularverfolgung (Lieferschein, Lieferscheinnummer) VALUES ('A1008', 'L24008')", second)
+            IniWrite("Allgemein", "SQL", "0")
+            Using d As New Dialogs(Fill("txtWWSPfad", w.Db), Fill("txtWWSPfad", second))
+                f.bbiEinstellungenAccess.PerformClick()
+                Assert.False(shown("L24008"))
+                f.bbiEinstellungenAccess.PerformClick()
+                Assert.True(shown("L24008"))
+                Assert.Empty(d.Unexpected)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EinstellungenAccess_SavesThePaths()
         Using w As New Wws(), d As New Dialogs(Fill("txtWWSPfad", "/daten/wws.mdb", "txtMDBPfad", "/daten/easylog.mdb", "txtCSVPfad", w.Work)), f As frmMain = w.Start()
             f.bbiEinstellungenAccess.PerformClick()

@@ -108,10 +108,10 @@ Public Class Wws
         IniWrite("Datenbank", "DBPass", "geheim")
     End Sub
 
-    ''' <summary>Reads the WWS file directly, to see what the program wrote.</summary>
-    Public Function Query(sql As String) As DataTable
+    ''' <summary>Reads the WWS file (or another) directly, to see what the program wrote.</summary>
+    Public Function Query(sql As String, Optional file As String = Nothing) As DataTable
         Dim dt As New DataTable
-        Using c As New SqliteConnection("Data Source=" & Db)
+        Using c As New SqliteConnection("Data Source=" & If(file, Db))
             c.Open()
             dt.Load(New SqliteCommand(sql, c).ExecuteReader())
         End Using

@@ -86,6 +86,7 @@ Public Class WwsTests
             IniWrite("DHL", "Abrechnungsnummer_Europaket", "22222222225401")
             Using f As frmMain = w.Start()
                 Row("L24003")("Status") = 1
+                Row("L24003").GetChildRows("Level1")(0)("Beschreibung") = "Schrauben"
                 Row("L24004")("Status") = 1
                 f.btnTransferPos.PerformClick()
                 Dim csv As String = Directory.GetFiles(Path.Combine(w.Work, "CSV"), "easylog_*.csv").Single()
