@@ -146,7 +146,11 @@ Namespace DevExpress.XtraGrid
             Controls.Add(G)
             Controls.Add(D)
             AddHandler G.CurrentCellChanged, Sub() Main?.RowMoved()
-            AddHandler G.RowHeaderMouseClick, Sub(s, e) Toggle(e.RowIndex)
+            ' Mono's DataGridView raises no RowHeaderMouseClick: a click on the row header comes as MouseClick.
+            AddHandler G.MouseClick, Sub(s, e)
+                                         Dim hit = G.HitTest(e.X, e.Y)
+                                         If hit.Type = DataGridViewHitTestType.RowHeader Then Toggle(hit.RowIndex)
+                                     End Sub
             AddHandler G.RowPostPaint, Sub(s, e)
                                            If Rel() IsNot Nothing AndAlso e.RowIndex < DV.Count Then e.Graphics.DrawString(If(Main.Expanded.Contains(DV(e.RowIndex).Row), "-", "+"), G.Font, Brushes.Black, e.RowBounds.Left + 16, e.RowBounds.Top + 3)
                                        End Sub
