@@ -141,6 +141,10 @@ Namespace DevExpress.XtraEditors
     Public Class LabelControl
         Inherits Label
         Private asm As LabelAutoSizeMode
+        ''' <summary>Sizes itself to its text, as DevExpress's label does with AutoSizeMode Default.</summary>
+        Public Sub New()
+            AutoSize = True
+        End Sub
         Public Shadows Property AutoSizeMode As LabelAutoSizeMode
             Get
                 Return asm
