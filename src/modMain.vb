@@ -51,6 +51,9 @@ Module modMain
                     End If
                 End If
                 Application.Run(_mainForm)
+                ' Mono's NotifyIcon does not add itself to Me.components, so nothing else disposes it,
+                ' and its finalizer at shutdown would keep the process from ending.
+                _mainForm.NotifyIconV.Dispose()
                 'Moved here SkinName saving, for possible prompt boxes exec from within the frmMain.FormClosing 
                 My.Settings.SkinName = UserLookAndFeel.Default.SkinName
                 My.Settings.Palette = UserLookAndFeel.Default.ActiveSvgPaletteName
