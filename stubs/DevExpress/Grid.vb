@@ -201,10 +201,10 @@ Namespace DevExpress.XtraGrid
         ''' <summary>Shows the child rows of the focused row below the main grid while that row is expanded.</summary>
         Friend Sub ShowDetail()
             If Main Is Nothing Then Return
-            Dim h = Main.FocusedRowHandle, r = Rel(), t = TryCast(LevelTree.Nodes.FirstOrDefault()?.LevelTemplate, GridView)
-            Dim show = r IsNot Nothing AndAlso t IsNot Nothing AndAlso h >= 0 AndAlso h < DV.Count AndAlso Main.Expanded.Contains(DV(h).Row)
+            Dim row = Main.RowAt(Main.FocusedRowHandle), r = Rel(), t = TryCast(LevelTree.Nodes.FirstOrDefault()?.LevelTemplate, GridView)
+            Dim show = r IsNot Nothing AndAlso t IsNot Nothing AndAlso row IsNot Nothing AndAlso Main.Expanded.Contains(row.Row)
             If show Then
-                Dim cv = DV(h).CreateChildView(r)
+                Dim cv = row.CreateChildView(r)
                 cv.Sort = t.SortString(cv.Table)
                 t.Fill(D, cv)
             End If
@@ -505,25 +505,30 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 If h >= 0 AndAlso h < g.Rows.Count AndAlso g.Columns.Count > 0 Then g.CurrentCell = g(Math.Max(g.CurrentCellAddress.X, 0), h)
             End Set
         End Property
-        Public Function GetFocusedRowCellValue(fieldName As String) As Object
-            Dim h = FocusedRowHandle
+        ''' <summary>The main view's row at handle h, Nothing where there is none.</summary>
+        Friend Function RowAt(h As Integer) As DataRowView
             If DV Is Nothing OrElse h < 0 OrElse h >= DV.Count Then Return Nothing
-            Return DV(h)(fieldName)
+            Return DV(h)
+        End Function
+        Public Function GetFocusedRowCellValue(fieldName As String) As Object
+            Return RowAt(FocusedRowHandle)?.Item(fieldName)
         End Function
         Public Sub SetFocusedRowCellValue(fieldName As String, value As Object)
-            Dim h = FocusedRowHandle
-            If DV Is Nothing OrElse h < 0 OrElse h >= DV.Count Then Return
-            DV(h).Row(fieldName) = If(value, DBNull.Value)
+            Dim h = FocusedRowHandle, r = RowAt(h)
+            If r Is Nothing Then Return
+            r.Row(fieldName) = If(value, DBNull.Value)
             GridControl.G.InvalidateRow(h)
         End Sub
         Public Sub ExpandMasterRow(rowHandle As Integer)
-            If DV Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= DV.Count Then Return
-            Expanded.Add(DV(rowHandle).Row)
+            Dim r = RowAt(rowHandle)
+            If r Is Nothing Then Return
+            Expanded.Add(r.Row)
             GridControl.ShowDetail()
         End Sub
         Public Sub CollapseMasterRow(rowHandle As Integer)
-            If DV Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= DV.Count Then Return
-            Expanded.Remove(DV(rowHandle).Row)
+            Dim r = RowAt(rowHandle)
+            If r Is Nothing Then Return
+            Expanded.Remove(r.Row)
             GridControl.ShowDetail()
         End Sub
         ''' <summary>One visible column for each DataColumn of the table.</summary>
