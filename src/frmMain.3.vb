@@ -9,12 +9,14 @@ Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
     Private Sub DatenAbrufen()
+        ' Outside the Try, so that a nested call does not run the Finally, which would end the
+        ' running fetch's grid update and clear its IsWorking.
+        If IsWorking Then
+            Return
+        End If
         Try
             lblStatus.Text = "Lade Daten..."
             pbarF.EditValue = 10
-            If IsWorking Then
-                Return
-            End If
             ' Without a connection the timer is stopped so it does not keep retrying. It is only
             ' re-enabled after the settings dialog gets a working connection.
             If Not ConnectionEstablished Then

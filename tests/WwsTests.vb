@@ -56,6 +56,21 @@ Public Class WwsTests
                 Application.DoEvents()
             End While
             Assert.Equal(1, Row("L24007")("Verfahren"))
+
+            ' A tick during a fetch from the menu leaves that fetch busy until it ends.
+            f.TimerV.Enabled = False
+            f.TimerV.Interval = 10
+            w.Query("INSERT INTO LieferscheinVerschickt (Lieferschein, Status, Anzahl) VALUES ('A1008', 0, 1), ('A1009', 0, 1); " &
+                    "INSERT INTO Formularverfolgung (Lieferschein, Lieferscheinnummer) VALUES ('A1008', 'L24008'), ('A1009', 'L24009')")
+            Dim status As New List(Of String)
+            AddHandler dtBearbeiten.RowChanged, Sub(s, e)
+                                                    status.Add(f.lblStatus.Text)
+                                                    Threading.Thread.Sleep(50)
+                                                End Sub
+            Using d2 As New Dialogs(Dialogs.Answer(DialogResult.Cancel))
+                f.bbiEinstellungenSQL.PerformClick()
+            End Using
+            Assert.Equal({"Lade Daten...", "Lade Daten..."}, status)
         End Using
     End Sub
 
