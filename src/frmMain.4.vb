@@ -15,8 +15,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Writes each approved row into a fresh copy of the template database, exports a CSV, then
-    ''' moves the copy to MDB_Path. Any exception ends the run silently, and Finally always removes
-    ''' the temporary file.
+    ''' moves the copy to MDB_Path. Any exception ends the run with its message, and Finally always
+    ''' closes the temporary database and removes its file.
     ''' </summary>
     Private Sub TransferPosMDB()
         Try
@@ -57,9 +57,11 @@ Partial Public Class frmMain
                 File.Copy(Application.StartupPath & "\easylogVorlage.mdb", tmpFileName)
             Catch ex As Exception
                 XtraMessageBox.Show("Fehler beim Kopieren der Datei. Zugriffsrechte prüfen!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' A temporary file that could not be deleted above is still there, with the old data.
+                Exit Sub
             End Try      ' Kopiert die Datei
 
-            ' A failed copy only shows a message, so this check is what actually stops the run.
+            ' A copy that raised no error but left no file stops the run here.
             If File.Exists(tmpFileName) = False Then
                 XtraMessageBox.Show("Zieldatenbank wurde nicht gefunden. Daten können nicht gespeichert werden." & vbNewLine & "Bitte prüfen Sie, ob ein Zugriff auf die Datei easylogTMP.mdb im Programmordner möglich ist und versuchen Sie es erneut.", "Zugriffsproblem", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
@@ -89,13 +91,13 @@ Partial Public Class frmMain
                         If curPacketCode = 7202 Or curPacketCode = 7203 Or curPacketCode = 7204 Or curPacketCode = 7225 Then
                             ' The row needs a column Gewicht1 up to Gewicht<Anzahl>. A missing
                             ' column throws and ends the whole run through the outer Catch.
-                            EiStr = NINS(dtBearbeiten.Rows(i)("Gewicht" & j)) & "1;1;1"
+                            EiStr = NINS(dtBearbeiten.Rows(i)("Gewicht" & j)) & ";1;1;1"
                         Else
                             EiStr = NINS(dtBearbeiten.Rows(i)("Gewicht" & j))
                         End If
 
                         ExtraStr = NINS(dtBearbeiten.Rows(i)("Service"))
-                        If NINI(ExtraStr <= 0) Then ExtraStr = ""
+                        If NINI(ExtraStr) <= 0 Then ExtraStr = ""
 
                         ' With several packages, each one becomes its own row with count 1 under
                         ' the same POOL_REFNR. A single package updates an existing row for that
@@ -205,10 +207,12 @@ Partial Public Class frmMain
 
 
         Catch ex As Exception
-
+            XtraMessageBox.Show(ex.Message, "Fehler!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
             IsWorking = False
+            ' Open after a cancel or an error, it would keep the file below from being deleted.
+            If ic IsNot Nothing Then ic.Close()
 
             'Temporäre DB löschen, die Daten stecken ja in der Zieldateien
             If File.Exists(Application.StartupPath & "\easylogTMP.mdb") = True Then
@@ -273,7 +277,7 @@ Partial Public Class frmMain
                         ' The extra suffix is appended to the code from the Verfahren, e.g.
                         ' Verfahren 53 with extra 5311 gives V53WPAK.V53COD. Extras without a Case
                         ' add nothing.
-                        Select Case dr("POOL_V_EXTRASLST")
+                        Select Case NINI(dr("POOL_V_EXTRASLST"))
                             Case 113, 5306
                                 pStr &= ".V00SPERR"
                             Case 114
