@@ -175,6 +175,8 @@ Partial Public Class frmMain
             MDB_Path = IniRead("Datenbank", "MDBPfad", "", "")
             UseWWSSQL = NINI(IniRead("Allgemein", "SQL", 1, ""))
             CSV_Path = IniRead("Allgemein", "CSVPfad", "", "")
+            ' Before the CSV folder, whose creation can fail and end this Try.
+            EinstellungenLadenDHL()
             If CSV_Path.Length = 0 Then
                 ' An empty CSV path falls back to the CSV folder under the program directory. It
                 ' is written back to the INI so later starts read the same path.
@@ -184,7 +186,6 @@ Partial Public Class frmMain
             If CSV_Path.Length > 0 AndAlso Not Directory.Exists(CSV_Path) Then
                 Directory.CreateDirectory(CSV_Path)
             End If
-            EinstellungenLadenDHL()
         Catch ex As Exception
 
         End Try

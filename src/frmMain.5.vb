@@ -261,8 +261,9 @@ Partial Public Class frmMain
                         ErrS &= ReturnS & vbNewLine
                     End If
                 Catch ex2 As Exception
-                    ' A failing row is reported and skipped, and the remaining rows are still
-                    ' written.
+                    ' A failing row is reported, counted as an error and skipped, and the
+                    ' remaining rows are still written.
+                    ErrS &= ex2.Message & vbNewLine
                     MessageBox.Show("Unerwarteter Fehler beim Speichern von Datensatz " & i & vbNewLine & "Fehlermeldung: " & ex2.ToString)
                 End Try
                 ' Percent done: with 4 rows, the first row gives 25. With no rows the loop does

@@ -116,10 +116,13 @@ Partial Public Class frmMain
                 ' schema.
                 dtBearbeiten.ReadXml(xmlPath & "ERRSTATE.xml")
                 ' The file is renamed so the question is not asked again at the next start. Month,
-                ' day, hour and minute are padded to two digits, so month 3 becomes 03. If a file
-                ' with that name already exists, File.Move throws. If the user answers No,
+                ' day, hour and minute are padded to two digits, so month 3 becomes 03. A file of
+                ' that name, from a restore within the same minute, holds an older state that was
+                ' restored into the one read here, and is replaced. If the user answers No,
                 ' ERRSTATE.xml stays and the question comes back next time.
-                IO.File.Move(xmlPath & "ERRSTATE.xml", xmlPath & "ERRSTATE_" & Now.Year.ToString() & Now.Month.ToString().PadLeft(2, "0"c) & Now.Day.ToString().PadLeft(2, "0"c) & Now.Hour.ToString().PadLeft(2, "0"c) & Now.Minute.ToString().PadLeft(2, "0"c) & ".xml")
+                Dim ziel As String = xmlPath & "ERRSTATE_" & Now.Year.ToString() & Now.Month.ToString().PadLeft(2, "0"c) & Now.Day.ToString().PadLeft(2, "0"c) & Now.Hour.ToString().PadLeft(2, "0"c) & Now.Minute.ToString().PadLeft(2, "0"c) & ".xml"
+                IO.File.Delete(ziel)
+                IO.File.Move(xmlPath & "ERRSTATE.xml", ziel)
             End If
         End If
 

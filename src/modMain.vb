@@ -169,6 +169,7 @@ Module modMain
             Return True
         Catch ex As Exception
             ErrStr = ex.ToString
+            If idb IsNot Nothing Then idb.Close()
             Return False
         End Try
     End Function
@@ -203,6 +204,7 @@ Module modMain
             Return True
         Catch ex As Exception
             ErrStr = ex.ToString
+            If idb IsNot Nothing Then idb.Close()
             Return False
         End Try
     End Function
@@ -326,7 +328,7 @@ Module modMain
 ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, _
 ByVal lpFileName As String) As Integer
     Private Declare Function WritePrivateProfileString Lib "kernel32.dll" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    Private Declare Function ShowWindow Lib "user32" (ByVal hWnd As IntPtr, ByVal nCmdShow As Long) As Long '//nCmdShow: [ 0 - 9 ] see MSDN.
+    Private Declare Function ShowWindow Lib "user32" (ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Integer '//nCmdShow: [ 0 - 9 ] see MSDN.
 #Region "Public Startup"
     Public _mainForm As TORDENOR.frmMain = Nothing
 #End Region

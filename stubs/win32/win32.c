@@ -99,7 +99,7 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
 }
 
 /* The window manager is the host's: nothing to change here. */
-long ShowWindow(void *hwnd, long cmd)
+int ShowWindow(void *hwnd, int cmd)
 {
     (void)hwnd; (void)cmd;
     return 0;
