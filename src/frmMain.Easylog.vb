@@ -1,6 +1,5 @@
 Imports System.IO
 Imports DevExpress.XtraEditors
-Imports DevExpress.Utils
 
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm

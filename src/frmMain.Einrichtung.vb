@@ -1,12 +1,5 @@
 Imports System.IO
-Imports DevExpress.XtraGrid
-Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraEditors
-Imports DevExpress.XtraEditors.Controls
-Imports DevExpress.XtraEditors.Repository
-Imports DevExpress.XtraPrinting.Native
-Imports DevExpress.XtraTab
-Imports DevExpress.XtraGrid.Views.BandedGrid.ViewInfo
 
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm

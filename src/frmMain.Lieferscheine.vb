@@ -1,10 +1,3 @@
-Imports System.IO.Ports
-Imports power = System.Math
-Imports System.Data.SqlClient
-Imports System.Net.Mail
-Imports sqlcommand = System.Data.SqlClient.SqlCommand
-Imports DevExpress.XtraGrid
-
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

@@ -1,8 +1,4 @@
-Imports System.Data.SqlClient
-Imports System.Data.OleDb
 Imports System.IO
-Imports System.Threading
-Imports System.Data.Common
 Imports DevExpress.XtraEditors
 
 

@@ -1,10 +1,4 @@
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement
-Imports System.Xml
-Imports DevExpress.Export
-Imports DevExpress.Sparkline
-Imports DevExpress.Utils.Serializing
 Imports DevExpress.XtraEditors
-Imports DevExpress.XtraGrid.Views.Grid
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class frmMain

@@ -1,6 +1,5 @@
 Imports DevExpress.LookAndFeel
 Imports DevExpress.XtraEditors
-Imports System.Runtime.InteropServices
 Module modMain
     Public debugmode As Boolean = False
     Public SQLConnected As Boolean = False
