@@ -206,7 +206,7 @@ Partial Public Class frmMain
             If sc.State = ConnectionState.Open Then Return True
             ' The placeholders are replaced in order with the raw INI values. Application Name
             ' identifies this session on the SQL Server.
-            sc = createSQLDBConnection("Server=###SERVER###;database=###DATABASE###;User ID=###USERID###;Pwd=###PASSWORD###;Application Name=DBaseUebernahme".Replace("###SERVER###", SQL_Server).Replace("###DATABASE###", SQL_DB).Replace("###USERID###", SQL_DBUser).Replace("###PASSWORD###", SQL_DBPass))
+            sc = createSQLDBConnection(SQLCSt.Replace("###SERVER###", SQL_Server).Replace("###DATABASE###", SQL_DB).Replace("###USERID###", SQL_DBUser).Replace("###PASSWORD###", SQL_DBPass))
             Try
                 If sc.State = ConnectionState.Closed Then
                     sc.Open()
@@ -244,7 +244,7 @@ Partial Public Class frmMain
             If ic.State = ConnectionState.Open Then Return True
             ' MDB_Path only has to be non-empty. The file actually opened is easylogTMP.mdb in the
             ' program directory.
-            ic = createOLEDBConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=##DBURI##;User ID=Admin;Password=;".Replace("##DBURI##", Application.StartupPath & "\easylogTMP.mdb"))
+            ic = createOLEDBConnection(OLECSt.Replace("##DBURI##", Application.StartupPath & "\easylogTMP.mdb"))
             Try
                 If ic.State = ConnectionState.Closed Then
                     ic.Open()
@@ -269,7 +269,7 @@ Partial Public Class frmMain
             End If
             If mc.State = ConnectionState.Open Then Return True
             ' Unlike the MDB check, this opens the file named by WWS_Path itself.
-            mc = createOLEDBConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=##DBURI##;User ID=Admin;Password=;".Replace("##DBURI##", WWS_Path))
+            mc = createOLEDBConnection(OLECSt.Replace("##DBURI##", WWS_Path))
             Try
                 If mc.State = ConnectionState.Closed Then
                     mc.Open()
