@@ -25,12 +25,10 @@ Partial Public Class frmMain
 
             Dim dtExists As New DataTable
             Dim sqlQuery As String = ""
-            Dim TargetOleDBConn = "Microsoft.ACE.OLEDB.12.0"
 
             Dim sqlQueryResult As String = ""
             Dim fileErrorCount As Integer = 0
 
-            Dim vStr As String = ""
             Dim curPkg As Int16 = 0
 
             Dim EiStr As String = ""
@@ -179,14 +177,14 @@ Partial Public Class frmMain
             End If
 
             'Erst Umbennenen, wenn Abholer aktiv!
-            Dim isLocked As Boolean = False
+            Dim abgebrochen As Boolean = False
             ' File.Move fails if the target exists, so this waits until the pickup process has
             ' removed the previous file. Answering No cancels the hand-over.
-            While File.Exists(MDB_Path) = True And isLocked = False
-                If XtraMessageBox.Show("Die Zieldatei existiert bereits und wartet darauf abgeholt zu werden." & vbNewLine & vbNewLine & "Erneut versuchen?", "Ziel existiert bereits", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.No Then isLocked = True
+            While File.Exists(MDB_Path) = True And abgebrochen = False
+                If XtraMessageBox.Show("Die Zieldatei existiert bereits und wartet darauf abgeholt zu werden." & vbNewLine & vbNewLine & "Erneut versuchen?", "Ziel existiert bereits", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.No Then abgebrochen = True
             End While
 
-            If isLocked = False Then
+            If abgebrochen = False Then
                 ' The export reads through ic, so it has to run before the connection is closed.
                 TransferPosCSV(lstRefNr)
                 ' The temporary database must be closed before it can be moved.
@@ -236,7 +234,6 @@ Partial Public Class frmMain
 
             Dim dtSend As New DataTable
             Dim sqlQuery As String = ""
-            Dim sqlQueryResult As String = ""
 
             If lstRefNr.Count > 0 Then
                 ' Each reference is quoted separately, e.g. A1 and B'2 give IN ('A1','B''2').

@@ -206,14 +206,14 @@ Partial Public Class frmMain
 	''' </summary>
 	Private Function CheckFieldSizes() As Boolean
         Try
-            Dim OneRow As DataRow()
-            OneRow = dtBearbeiten.Select("Status = 1 AND Versandart = 'DHL'")
-            If OneRow.Length > 0 Then
+            Dim dhlRows As DataRow()
+            dhlRows = dtBearbeiten.Select("Status = 1 AND Versandart = 'DHL'")
+            If dhlRows.Length > 0 Then
                 Dim i As Integer
-                For i = 0 To OneRow.Length - 1
-                    If NINS(OneRow(i).Item("KdName")).Length > 40 Then
-                        If Inputbox.Show("Kunden-Name zu lang (max.40). Neuen Namen eingeben!", "Feld zu lang", NINS(OneRow(i).Item("KdName"))) = DialogResult.OK Then
-                            OneRow(i).Item("KdName") = NINS(Inputbox.defaultvalue.Text)
+                For i = 0 To dhlRows.Length - 1
+                    If NINS(dhlRows(i).Item("KdName")).Length > 40 Then
+                        If Inputbox.Show("Kunden-Name zu lang (max.40). Neuen Namen eingeben!", "Feld zu lang", NINS(dhlRows(i).Item("KdName"))) = DialogResult.OK Then
+                            dhlRows(i).Item("KdName") = NINS(Inputbox.defaultvalue.Text)
                         Else
                             Return False
                         End If
@@ -223,36 +223,36 @@ Partial Public Class frmMain
                         i -= 1
                         Continue For
                     End If
-                    If NINS(OneRow(i).Item("KdName2")).Length > 40 Then
-                        If Inputbox.Show("Kunden-Name2 zu lang (max.40). Neuen Namen eingeben!", "Feld zu lang", NINS(OneRow(i).Item("KdName2"))) = DialogResult.OK Then
-                            OneRow(i).Item("KdName2") = NINS(Inputbox.defaultvalue.Text)
+                    If NINS(dhlRows(i).Item("KdName2")).Length > 40 Then
+                        If Inputbox.Show("Kunden-Name2 zu lang (max.40). Neuen Namen eingeben!", "Feld zu lang", NINS(dhlRows(i).Item("KdName2"))) = DialogResult.OK Then
+                            dhlRows(i).Item("KdName2") = NINS(Inputbox.defaultvalue.Text)
                         Else
                             Return False
                         End If
                         i -= 1
                         Continue For
                     End If
-                    If NINS(OneRow(i).Item("PLZ")).Length > 10 Then
-                        If Inputbox.Show("PLZ zu lang (max.10). Neue PLZ eingeben!", "Feld zu lang", NINS(OneRow(i).Item("PLZ"))) = DialogResult.OK Then
-                            OneRow(i).Item("PLZ") = NINS(Inputbox.defaultvalue.Text)
+                    If NINS(dhlRows(i).Item("PLZ")).Length > 10 Then
+                        If Inputbox.Show("PLZ zu lang (max.10). Neue PLZ eingeben!", "Feld zu lang", NINS(dhlRows(i).Item("PLZ"))) = DialogResult.OK Then
+                            dhlRows(i).Item("PLZ") = NINS(Inputbox.defaultvalue.Text)
                         Else
                             Return False
                         End If
                         i -= 1
                         Continue For
                     End If
-                    If NINS(OneRow(i).Item("Ort")).Length > 40 Then
-                        If Inputbox.Show("Ort zu lang (max.40). Neuen Ortsnamen eingeben!", "Feld zu lang", NINS(OneRow(i).Item("Ort"))) = DialogResult.OK Then
-                            OneRow(i).Item("Ort") = NINS(Inputbox.defaultvalue.Text)
+                    If NINS(dhlRows(i).Item("Ort")).Length > 40 Then
+                        If Inputbox.Show("Ort zu lang (max.40). Neuen Ortsnamen eingeben!", "Feld zu lang", NINS(dhlRows(i).Item("Ort"))) = DialogResult.OK Then
+                            dhlRows(i).Item("Ort") = NINS(Inputbox.defaultvalue.Text)
                         Else
                             Return False
                         End If
                         i -= 1
                         Continue For
                     End If
-                    If NINS(OneRow(i).Item("Strasse")).Length > 30 Then
-                        If Inputbox.Show("Straße zu lang (max.30). Neuen Straßennamen eingeben!", "Feld zu lang", NINS(OneRow(i).Item("Strasse"))) = DialogResult.OK Then
-                            OneRow(i).Item("Strasse") = NINS(Inputbox.defaultvalue.Text)
+                    If NINS(dhlRows(i).Item("Strasse")).Length > 30 Then
+                        If Inputbox.Show("Straße zu lang (max.30). Neuen Straßennamen eingeben!", "Feld zu lang", NINS(dhlRows(i).Item("Strasse"))) = DialogResult.OK Then
+                            dhlRows(i).Item("Strasse") = NINS(Inputbox.defaultvalue.Text)
                         Else
                             Return False
                         End If

@@ -10,27 +10,23 @@ Partial Public Class frmMain
 
     Private Sub TransferPosCSVoMDB()
         Try
-            Dim dt As New Data.DataTable
             Dim PSK As String = ""
-            Dim tt As String = ""
-            Dim ReturnS As String = ""
-            Dim Abr As String = ""
-            Dim filter As String = ""
-            Dim pdt As String = ""
+            Dim csv As String = ""
+            Dim sErr As String = ""
             ' Saves the current rows to the database first. The export carries on whatever the
             ' save returns.
-            DTinDB(pdt)
+            DTinDB(sErr)
 
             '####### Header
             Dim column As DataColumn
-            ReturnS = ""
+            csv = ""
             For Each column In dtBearbeiten.Columns
                 ' All Gewicht columns collapse into one "Gewicht" field at the position of
                 ' Gewicht1, matching the per-parcel weight written below.
                 If Not column.ColumnName.StartsWith("Gewicht") Then
-                    ReturnS &= IIf(ReturnS.Length > 0, "|", "") & column.ColumnName
+                    csv &= IIf(csv.Length > 0, "|", "") & column.ColumnName
                 ElseIf column.ColumnName = "Gewicht1" Then
-                    ReturnS &= "|Gewicht"
+                    csv &= "|Gewicht"
                 End If
             Next
             ' The header names the detail columns six times, suffixed 1 to 6. Data lines append
@@ -38,7 +34,7 @@ Partial Public Class frmMain
             For i As Integer = 1 To 6
                 For Each column In dtBearbeitenDetail.Columns
                     If column.ColumnName <> "LsNr" And column.ColumnName <> "Position" Then
-                        ReturnS &= IIf(ReturnS.Length > 0, "|", "") & column.ColumnName & i
+                        csv &= IIf(csv.Length > 0, "|", "") & column.ColumnName & i
                     End If
                 Next
             Next
@@ -112,13 +108,13 @@ Partial Public Class frmMain
                 End Select
                 r("PSK") = PSK
 
-                Dim rows12() As DataRow = r.GetChildRows("Level1")
+                Dim positionen() As DataRow = r.GetChildRows("Level1")
                 Select Case r("Verfahren")
                     Case 53
                         ' International parcels need a first customs row with a description and
                         ' with non-zero quantity, weight and value. Only the first child row is
                         ' checked.
-                        If rows12.Length = 0 OrElse rows12(0)("Beschreibung").ToString.Length = 0 OrElse NINI(rows12(0)("Menge")) = 0 OrElse NIND(rows12(0)("Gewicht")) = 0 OrElse NIND(rows12(0)("Wert")) = 0 Then r("Status") = 3
+                        If positionen.Length = 0 OrElse positionen(0)("Beschreibung").ToString.Length = 0 OrElse NINI(positionen(0)("Menge")) = 0 OrElse NIND(positionen(0)("Gewicht")) = 0 OrElse NIND(positionen(0)("Wert")) = 0 Then r("Status") = 3
                     Case 54
                         ' Europaket needs a Frankatur, either already present or set by services
                         ' 5410 to 5413.
@@ -126,18 +122,18 @@ Partial Public Class frmMain
                 End Select
 
                 If r("Status") = 1 Then
-                    ' One line per parcel. Parcel ic takes its weight from Gewicht{ic}, so Anzahl
+                    ' One line per parcel. Parcel n takes its weight from Gewicht{n}, so Anzahl
                     ' 3 gives three lines with Gewicht1, Gewicht2 and Gewicht3. An Anzahl above
                     ' the number of Gewicht columns throws and aborts the whole export.
-                    For ic As Integer = 1 To r("Anzahl")
-                        ReturnS &= vbNewLine
+                    For paket As Integer = 1 To r("Anzahl")
+                        csv &= vbNewLine
                         For Each column In dtBearbeiten.Columns
                             If Not column.ColumnName.StartsWith("Gewicht") Then
                                 ' Data fields always end with "|", so every data line has a
                                 ' trailing separator that the header lacks.
-                                ReturnS &= r(column) & "|"
+                                csv &= r(column) & "|"
                             ElseIf column.ColumnName = "Gewicht1" Then
-                                ReturnS &= r("Gewicht" & ic) & "|"
+                                csv &= r("Gewicht" & paket) & "|"
                             End If
                         Next
                         ' Every parcel line of a shipment repeats all of its customs rows.
@@ -145,7 +141,7 @@ Partial Public Class frmMain
                         For Each rd As DataRow In childRows
                             For Each column In dtBearbeitenDetail.Columns
                                 If column.ColumnName <> "LsNr" And column.ColumnName <> "Position" Then
-                                    ReturnS &= rd(column) & "|"
+                                    csv &= rd(column) & "|"
                                 End If
                             Next
                         Next
@@ -160,7 +156,7 @@ Partial Public Class frmMain
             Dim d As String = Path.GetDirectoryName(MDB_Path)
             Dim fn As String
             fn = Path.GetFileNameWithoutExtension(MDB_Path) & "_" & Now.ToString("yyyyMMdd_HHmmss") & ".csv"
-            File.WriteAllText(Path.Combine(d, fn), ReturnS)
+            File.WriteAllText(Path.Combine(d, fn), csv)
             ' The file is written next to the database first and only then moved, so it reaches
             ' the export folder only after it is fully written. The move fails if a file of the
             ' same name already exists there, for example after two exports within one second. The
@@ -198,10 +194,10 @@ Partial Public Class frmMain
 
     Private Sub btnInDBSchreiben_Click(sender As Object, e As EventArgs) Handles btnInDBSchreiben.Click
         Try
-            Dim pdt As String = ""
+            Dim sErr As String = ""
 
-            If Not DTinDB(pdt) Then
-                DevExpress.XtraEditors.XtraMessageBox.Show("Es sind Fehler beim Speichern aufgetreten!" & vbNewLine & "Folgende Fehler wurden ausgegeben: " & vbNewLine & pdt,
+            If Not DTinDB(sErr) Then
+                DevExpress.XtraEditors.XtraMessageBox.Show("Es sind Fehler beim Speichern aufgetreten!" & vbNewLine & "Folgende Fehler wurden ausgegeben: " & vbNewLine & sErr,
                                                            "Problem beim Speichern", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception

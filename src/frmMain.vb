@@ -65,9 +65,9 @@ Partial Public Class frmMain
 
 
 
-        Dim uebertraegt As Integer = PrepareEAdtALL()
+        Dim aufbereitet As Integer = PrepareEAdtALL()
         ' A result below 15 is reported as an error, but loading continues.
-        If uebertraegt < 15 Then MessageBox.Show("Beim Aufbereiten der DHL-Services-Tabellen ist ein Fehler aufgetreten.", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        If aufbereitet < 15 Then MessageBox.Show("Beim Aufbereiten der DHL-Services-Tabellen ist ein Fehler aufgetreten.", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         GLUEsFüllen()
 

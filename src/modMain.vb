@@ -276,7 +276,6 @@ Module modMain
     Function IniRead(Section As String, Key As String, Optional ByVal DefValue As String = "", Optional ByVal IPath As String = "") As String
         Try
             Dim sbuffer As String
-            Dim infile As Integer
             If IPath.Length = 0 Then
                 ' Without a path, the file is <ProductName>.ini in the program folder.
                 IPath = Application.StartupPath + "\" + Application.ProductName + ".ini"
@@ -285,7 +284,7 @@ Module modMain
             ' Values longer than 1023 characters are cut off by the 1024-character buffer. The
             ' ANSI entry point converts text with the system code page, so characters outside it
             ' do not come back unchanged.
-            infile = GetPrivateProfileString(Section, Key, "", sbuffer, 1024, IPath)
+            GetPrivateProfileString(Section, Key, "", sbuffer, 1024, IPath)
             ' The API copies the value and its terminating NUL into the space-filled buffer. This
             ' loop strips only the trailing spaces after the NUL, so spaces at the end of the
             ' value itself are kept.
@@ -310,11 +309,10 @@ Module modMain
     ''' </summary>
     Function IniWrite(Section As String, Key As String, Value As String, Optional ByVal IPath As String = "")
         Try
-            Dim infile As Integer
             If IPath.Length = 0 Then
                 IPath = Application.StartupPath + "\" + Application.ProductName + ".ini"
             End If
-            infile = WritePrivateProfileString(Section, Key, Value, IPath)
+            WritePrivateProfileString(Section, Key, Value, IPath)
             IniWrite = True
         Catch ex As Exception
             MessageBox.Show("Fehler beim Schreiben der Einstellungen", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
