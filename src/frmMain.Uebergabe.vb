@@ -52,7 +52,7 @@ Partial Public Class frmMain
                     Case 53 ' V53WPAK - Paket International
                         PSK = "V53WPAK.V53VV"
                         r("Abrechnungsnummer") = DHL_Abnr_International
-                    Case 54 ' V54WPAK - Europaket
+                    Case 54 ' V54EPAK - Europaket
                         PSK = "V54EPAK"
                         r("Abrechnungsnummer") = DHL_Abnr_Europaket
                 End Select
@@ -64,15 +64,15 @@ Partial Public Class frmMain
                 Select Case r("Service")
                     Case 113, 5306   ' Sperrgutservice
                         PSK &= ".V00SPERR"
-                    Case 114  ' Vorausverpackung
+                    Case 114  ' Nachnahme
                         PSK &= ".V01BLNN"
-                    Case 119, 120   ' Teilverpackung
+                    Case 119, 120   ' Transportversicherung
                         PSK &= ".V01TV"
-                    Case 5309 ' Reservierungsservice (52 Std. Vorankündigung)
+                    Case 5309 ' Rückschein
                         PSK &= ".V53RS"
                     Case 5311 ' Nachnahme
                         PSK &= ".V53COD"
-                    Case 5313 ' Wertversicherung
+                    Case 5313 ' Vorausverfügung
                         PSK &= ".V53VV"
                     Case 5398
                         PSK &= ".V53TV"
