@@ -1,6 +1,6 @@
 Imports TORDENOR
 
-''' <summary>Job 7: editing the notes in the grid, as a user picks values in its drop-downs.</summary>
+''' <summary>Editing the notes in the grid, as a user picks values in its drop-downs.</summary>
 Public Class GridTests
     Private Shared Function Grid(f As frmMain, name As String) As DataGridView
         Return CType(f.gcLieferscheine.Controls.Find(name, True)(0), DataGridView)

@@ -1,6 +1,6 @@
 Imports TORDENOR
 
-''' <summary>The rules in modMain that the jobs rest on.</summary>
+''' <summary>The rules in modMain that the program rests on.</summary>
 Public Class ModMainTests
     <Fact>
     Public Sub PrepareEAdtALL_BuildsAllFourTables()
