@@ -190,7 +190,7 @@ Partial Public Class frmMain
                 ' The temporary database must be closed before it can be moved.
                 ic.Close()
                 Try
-                    File.Move(Application.StartupPath & "\easylogTMP.mdb", MDB_Path)
+                    File.Move(tmpFileName, MDB_Path)
                 Catch ex As Exception
                     XtraMessageBox.Show("Beim Umbenennen der temp. Datei in die Zieldatei ist ein Fehler aufgetreten.", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try
